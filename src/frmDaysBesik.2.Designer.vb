@@ -51,4 +51,18 @@ Partial Class frmDaysBesik
     Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
     Friend WithEvents bBtn아침출력 As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents bBtn점심출력 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bBtn저녁출력 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents bBtn기타출력 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents popPrint As DevExpress.XtraBars.PopupMenu
+    Private TextCellType8 As New FarPoint.Win.Spread.CellType.TextCellType()
+    Private components As System.ComponentModel.IContainer
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        MyBase.Dispose(disposing)
+    End Sub
 End Class

@@ -129,7 +129,7 @@ WHERE bl_auto = {auto}"
 		' The current doctor selection is kept across the refill, because the list depends on the
 		' date.
 		Dim DayBeSikReg As String = CsCombo.SelectedValue(cmbJinchal)
-		pelnodexModCommon.modCommon.ComboSet_Doctor(cmbJinchal, Me.GetYmd, True, False, YangHanCode = "2")
+		MCombox_Doctor(cmbJinchal, Me.GetYmd, False, YangHanCode = "2", True)
 		If DayBeSikReg <> Nothing Then
 			CsCombo.SelectedValue(cmbJinchal) = DayBeSikReg
 		End If
@@ -148,7 +148,7 @@ WHERE bl_auto = {auto}"
 		My_EXECUTE(myCon, strSql, WSREC.DBDir)
 	End Sub
 
-	Private Sub frmDaysBesik_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub frmDaysBesik_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		SpreadSetCursor(Me)
 		Me.DesktopLocation = New Point(0, 0)
 		Me.Size = New Size(1280, 930)
@@ -158,6 +158,15 @@ WHERE bl_auto = {auto}"
 		Else
 			Me.Text = $"한방식이등록[ {mUsrR.ID}-{mUsrR.Name} ]"
 		End If
+
+		_controller = New DaysBesikController(Me)
+		For y As Integer = Date.Now.Year - 5 To Date.Now.Year + 1
+			cmbYear.Items.Add(y & "년")
+		Next
+		cmbYear.Text = Date.Now.Year & "년"
+		DateInput.Value = Date.Today
+		Environment_Setting()
+		mySettingLoad()
 
 		Call mSearch()
 		' The flag is set only after the first search has finished loading the grid.
@@ -238,11 +247,11 @@ WHERE bl_auto = {auto}"
 		PrintPart("점심")
 	End Sub
 
-	Private Sub bBtn저녁출력_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+	Private Sub bBtn저녁출력_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bBtn저녁출력.ItemClick
 		PrintPart("저녁")
 	End Sub
 
-	Private Sub bBtn기타출력_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+	Private Sub bBtn기타출력_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles bBtn기타출력.ItemClick
 		PrintPart("기타")
 	End Sub
 

@@ -51,6 +51,26 @@ Partial Public Class frmDaysBesik
     End Sub
 
     ''' <summary>
+    ''' 식이참고사항등록: 오른쪽 클릭한 메모 칸의 글을 br 에 "20" 코드로 등록한다.
+    ''' </summary>
+    Private Sub btn_pFoodMemoAdd_Click(sender As Object, e As EventArgs) Handles btn_pFoodMemoAdd.Click
+        Dim memo As String = Trim(sprList.Sheets(0).Cells(sprList.Sheets(0).ActiveRowIndex, Val(ContextMenuBar1.Tag)).Text)
+        If memo = "" Then
+            Msg("등록할 식이참고사항을 입력하세요.")
+            Exit Sub
+        End If
+        If CType(sprList.Sheets(0).Columns("아침메모").CellType, ComboBoxCellType).Items.Contains(memo) Then
+            Msg("이미 등록된 식이참고사항입니다.")
+            Exit Sub
+        End If
+
+        ktTableAdd()
+        Dim code As String = "20" & Format(myCon.ExecuteScalar(Of Integer)("SELECT IFNULL(MAX(CAST(SUBSTRING(br_code, 3) AS UNSIGNED)), 0) + 1 FROM br WHERE LEFT(br_code, 2) = '20'"), "00")
+        DpExecute(myCon, "INSERT INTO br (br_code, br_myung) VALUES (@code, @memo)", New With {code, memo}, "br")
+        MComboBox_Memo()
+    End Sub
+
+    ''' <summary>
     ''' Nothing becomes "". The result is always placed inside single quotes in the SQL text.
     ''' </summary>
     Private Function EscapeSqlValue(ByVal Value As String) As String

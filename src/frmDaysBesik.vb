@@ -43,6 +43,7 @@ Partial Public Class frmDaysBesik
         If dT.Rows.Count = 0 Then
         Else
             For Each oRow As DataRow In dT.Rows
+                bR.Ymd = Trim(oRow("blymd" & fr) & "")
                 ' Val turns a null, empty or non-numeric value into 0, so BlAuto always holds
                 ' a number string.
                 bR.BlAuto = CStr(Val(oRow("blauto" & fr) & ""))
@@ -114,6 +115,108 @@ Partial Public Class frmDaysBesik
     End Function
 #End Region
 
+
+#Region "조회 mSearch"
+    ''' <summary> 조회일자 yyyyMMdd: 연도는 cmbYear, 월일은 DateInput </summary>
+    Friend Function GetYmd() As String
+        Return Format(Val(cmbYear.Text), "0000") & Format(DateInput.Value, "MMdd")
+    End Function
+
+    Private Sub mSearch()
+        Dim prevLoadChk As Boolean = FormLoadChk
+        FormLoadChk = False
+        SearchYmd = GetYmd()
+
+        Dim Sql As String = " SELECT iw_chart, iw_suname, iw_yuhyung, iw_bscode, iw_sex, iw_nai, iw_ibymd FROM ipwon "
+        Sql &= " WHERE iw_ibymd <= @ymd AND (iw_toymd = '' OR iw_toymd >= @ymd) AND iw_saup = @saup "
+        Sql &= " AND EXISTS (SELECT 1 FROM doctor WHERE doctor_code = iw_doctor AND doctor_kwamok " & If(YangHanCode = "1", "< '80'", ">= '80'") & ") "
+        Dim station As String = csCombo.SelectedValue(cmbStation) & ""
+        Dim room As String = csCombo.SelectedValue(cmbDong) & ""
+        Dim doctor As String = csCombo.SelectedValue(cmbJinchal) & ""
+        If station <> "" AndAlso station <> "00" Then Sql &= " AND LEFT(iw_bscode, 3) = @station "
+        If room <> "" AndAlso room <> "00" Then Sql &= " AND SUBSTRING(iw_bscode, 4, 4) = @room "
+        If doctor <> "" AndAlso doctor <> "00" Then Sql &= " AND iw_doctor = @doctor "
+        Sql &= " ORDER BY iw_bscode, iw_chart "
+        Dim dT As New DataTable
+        Using reader = myCon.ExecuteReader(Sql, New With {.ymd = SearchYmd, .saup = Strings.Left(cmbSaup.Text, 2), station, room, doctor})
+            dT.Load(reader)
+        End Using
+
+        Dim codeTable As DataTable = GetDataTable_BesikCode()
+        Dim bcDisp As New BesikCodeData.Display(codeTable)
+        Dim dicWard As Dictionary(Of String, String) = SetWardStation_Dictionary()
+
+        With sprList.Sheets(0)
+            .ClearSelection()
+            .RowCount = 0
+            .RowCount = dT.Rows.Count
+            For row As Integer = 0 To dT.Rows.Count - 1
+                Dim bR As New BesikRecord
+                bR.Chart = Trim(dT.Rows(row)("iw_chart") & "")
+                bR.Suname = Trim(dT.Rows(row)("iw_suname") & "")
+                bR.Yuhyung = Trim(dT.Rows(row)("iw_yuhyung") & "")
+                bR.BsCode = Trim(dT.Rows(row)("iw_bscode") & "")
+                bR.Sex = Trim(dT.Rows(row)("iw_sex") & "")
+                bR.Nai = Trim(dT.Rows(row)("iw_nai") & "")
+                bR.Ibymd = Trim(dT.Rows(row)("iw_ibymd") & "")
+                Dim newR As BesikRecord = bR
+                bR = besikSeek(bR, SearchYmd)
+
+                ' 전체취소 시 이전항목 보기: 당일 네 끼가 모두 취소되었으면 당일이 없는 것처럼 이전 명단으로 본다.
+                If chkPrevDay.Checked AndAlso bR.Ymd = SearchYmd AndAlso bR.Breakfast.Cancel = "1" AndAlso bR.Lunch.Cancel = "1" AndAlso bR.Dinner.Cancel = "1" AndAlso bR.Etc.Cancel = "1" Then
+                    Dim prevYmd As String = Date.ParseExact(SearchYmd, "yyyyMMdd", CultureInfo.InvariantCulture).AddDays(-1).ToString("yyyyMMdd")
+                    bR = besikSeek(newR, prevYmd)
+                    If (WSREC.Setup231 = "0" Or Trim(WSREC.Setup231) = "") AndAlso bR.Ymd = prevYmd Then TrySetLastBesik(bR)
+                End If
+
+                ClearCode(codeTable, bR)
+                SetNameToBl(bcDisp, bR)
+
+                .Cells(row, .Columns("병실").Index).Value = WardStationSeek(bR.BsCode, dicWard)
+                .Cells(row, .Columns("차트번호").Index).Value = bR.Chart
+                .Cells(row, .Columns("수진자").Index).Value = bR.Suname
+                .Cells(row, .Columns("유형").Index).Value = bR.Yuhyung
+                .Cells(row, .Columns("성").Index).Value = bR.Sex
+                .Cells(row, .Columns("나이").Index).Value = bR.Nai
+                SetBesikToSheet(row, "아침", bR.Breakfast)
+                SetBesikToSheet(row, "점심", bR.Lunch)
+                SetBesikToSheet(row, "저녁", bR.Dinner)
+                SetBesikToSheet(row, "기타", bR.Etc)
+                .Cells(row, .Columns("아침처리자").Index).Value = bR.Breakfast.DataExisitingInUser
+                .Cells(row, .Columns("점심처리자").Index).Value = bR.Lunch.DataExisitingInUser
+                .Cells(row, .Columns("저녁처리자").Index).Value = bR.Dinner.DataExisitingInUser
+                .Cells(row, .Columns("기타처리자").Index).Value = bR.Etc.DataExisitingInUser
+                .Cells(row, .Columns("총칼로리").Index).Value = Val(bR.Breakfast.Calory) + Val(bR.Lunch.Calory) + Val(bR.Dinner.Calory) + Val(bR.Etc.Calory)
+                .Cells(row, .Columns("blAuto").Index).Value = bR.BlAuto
+                .Cells(row, 0).Tag = bR
+                .Cells(row, 1).Tag = bR
+            Next
+        End With
+
+        CodeVisible = chkShowCode.Checked
+        FormLoadChk = prevLoadChk
+    End Sub
+
+    ''' <summary>
+    ''' 이전 날짜의 명단이면 그날 마지막 식이(저녁, 점심, 아침 순으로 식이나 보호자 코드가 있는 것)를
+    ''' 조회일의 아침, 점심, 저녁으로 한다. 코드가 있는 식이가 없으면 그대로 둔다.
+    ''' </summary>
+    Private Sub TrySetLastBesik(ByRef bR As BesikRecord)
+        Dim last As BesikListRecord
+        If bR.Dinner.Gubun <> "" Or bR.Dinner.BGubun <> "" Then
+            last = bR.Dinner
+        ElseIf bR.Lunch.Gubun <> "" Or bR.Lunch.BGubun <> "" Then
+            last = bR.Lunch
+        ElseIf bR.Breakfast.Gubun <> "" Or bR.Breakfast.BGubun <> "" Then
+            last = bR.Breakfast
+        Else
+            Exit Sub
+        End If
+        bR.Breakfast = last
+        bR.Lunch = last
+        bR.Dinner = last
+    End Sub
+#End Region
 
 #Region "식이 자세히"
     ''' <summary>
