@@ -109,11 +109,21 @@ Namespace DevComponents.DotNetBar
         Public Property ForeColor As Color = Color.Empty
         Public Property Font As Font
         Friend Overrides Function CreateMenuItem() As ToolStripItem
-            Dim l As New ToolStripLabel(Text)
+            Dim l As New LabelLine With {.Text = Text}
             If Not ForeColor.IsEmpty Then l.ForeColor = ForeColor
             If Font IsNot Nothing Then l.Font = Font
             Return l
         End Function
+    End Class
+
+    ''' <summary>Menu line that stays open when clicked.</summary>
+    Friend Class LabelLine
+        Inherits ToolStripLabel
+        Protected Overrides ReadOnly Property DismissWhenClicked As Boolean
+            Get
+                Return False
+            End Get
+        End Property
     End Class
 
     ''' <summary>
@@ -141,6 +151,11 @@ Namespace DevComponents.DotNetBar
             If item Is Nothing Then Exit Sub
             Dim strip As New ContextMenuStrip With {.Tag = Me}
             If Font IsNot Nothing Then strip.Font = Font
+            AddHandler strip.Closing, Sub(s, e)
+                                          Dim it = strip.GetItemAt(strip.PointToClient(Cursor.Position))
+                                          e.Cancel = e.CloseReason = ToolStripDropDownCloseReason.ItemClicked AndAlso TypeOf it Is LabelLine
+                                          Console.WriteLine("closing " & e.CloseReason.ToString & " " & e.Cancel & " " & Environment.StackTrace)
+                                      End Sub
             For Each i In item.SubItems
                 strip.Items.Add(i.CreateMenuItem())
             Next
