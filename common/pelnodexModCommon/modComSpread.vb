@@ -48,7 +48,7 @@ Namespace pelnodexModComSpread
         ''' then kept for the context menu.
         ''' </summary>
         Public Sub SetActiveCell_RClick(spread As FpSpread, e As CellClickEventArgs)
-            Dim sv As SheetView = spread.Sheets(0)
+            Dim sv As SheetView = spread.ActiveSheet
             If sv.SelectionCount > 0 AndAlso sv.IsSelected(e.Row, e.Column) Then Exit Sub
             sv.ClearSelection()
             sv.SetActiveCell(e.Row, e.Column)

@@ -3,7 +3,6 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Collections.Specialized
-Imports System.ComponentModel
 Imports Dapper
 Imports MySql.Data.MySqlClient
 
@@ -22,7 +21,7 @@ Namespace pelnodexModCommon
         Public Structure WSRecord
             ''' <summary> The database name used by every My_SELECT. </summary>
             Dim DBDir As String
-            ''' <summary> Setup option 231. "0" or blank lets a past day's meals carry over. </summary>
+            ''' <summary> Setup option 231, read by besikSeek ("0" or blank: it runs TrySetLastBesik). </summary>
             Dim Setup231 As String
         End Structure
 
@@ -146,26 +145,6 @@ Namespace pelnodexModCommon
             If dt.Rows.Count = 0 Then Return ""
             Return Trim(dt.Rows(0)(0) & "")
         End Function
-
-        ''' <summary>
-        ''' Fills combo with the doctors working on ymd ("code name", value code), regular doctors
-        ''' (kwamok below '80') or hanbang ones ('80' up) unless allKwamok; listAll puts "00 전체" first.
-        ''' </summary>
-        Public Sub ComboSet_Doctor(combo As Object, ymd As String, Optional listAll As Boolean = False, Optional allKwamok As Boolean = False, Optional hanbang As Boolean = False)
-            Dim sql As String = "SELECT DISTINCT doctor_code, doctor_myung FROM doctor WHERE doctor_ymd <= @ymd AND (doctor_jungji = '' OR doctor_jungji >= @ymd)"
-            If Not allKwamok Then sql &= If(hanbang, " AND doctor_kwamok >= '80'", " AND doctor_kwamok < '80'")
-            Dim dt = QueryTable(sql & " ORDER BY doctor_code", New With {ymd})
-            Dim dic As New Dictionary(Of String, String)
-            If listAll Then dic("00") = "00 전체"
-            For Each r As DataRow In dt.Rows
-                dic(r(0) & "") = r(0) & " " & r(1)
-            Next
-            Dim c As ComboBox = combo
-            c.DataSource = New BindingSource(dic, Nothing)
-            c.DisplayMember = "Value"
-            c.ValueMember = "Key"
-            If dic.Count > 0 Then c.SelectedIndex = 0
-        End Sub
 
         ''' <summary> Appends a time-stamped line to ErrLog.txt beside the program; show also shows it. </summary>
         Public Sub ErrLog2(text As String, Optional show As Boolean = False)

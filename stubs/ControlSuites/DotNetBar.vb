@@ -109,21 +109,11 @@ Namespace DevComponents.DotNetBar
         Public Property ForeColor As Color = Color.Empty
         Public Property Font As Font
         Friend Overrides Function CreateMenuItem() As ToolStripItem
-            Dim l As New LabelLine With {.Text = Text}
+            Dim l As New ToolStripLabel(Text)
             If Not ForeColor.IsEmpty Then l.ForeColor = ForeColor
             If Font IsNot Nothing Then l.Font = Font
             Return l
         End Function
-    End Class
-
-    ''' <summary>Menu line that stays open when clicked.</summary>
-    Friend Class LabelLine
-        Inherits ToolStripLabel
-        Protected Overrides ReadOnly Property DismissWhenClicked As Boolean
-            Get
-                Return False
-            End Get
-        End Property
     End Class
 
     ''' <summary>
@@ -149,13 +139,7 @@ Namespace DevComponents.DotNetBar
             control.ContextMenuStrip = Nothing
             If old IsNot Nothing AndAlso old.Tag Is Me AndAlso Not old.Visible Then old.Dispose()
             If item Is Nothing Then Exit Sub
-            Dim strip As New ContextMenuStrip With {.Tag = Me}
-            If Font IsNot Nothing Then strip.Font = Font
-            AddHandler strip.Closing, Sub(s, e)
-                                          Dim it = strip.GetItemAt(strip.PointToClient(Cursor.Position))
-                                          e.Cancel = e.CloseReason = ToolStripDropDownCloseReason.ItemClicked AndAlso TypeOf it Is LabelLine
-                                          Console.WriteLine("closing " & e.CloseReason.ToString & " " & e.Cancel & " " & Environment.StackTrace)
-                                      End Sub
+            Dim strip As New ContextMenuStrip With {.Tag = Me, .Font = Font}
             For Each i In item.SubItems
                 strip.Items.Add(i.CreateMenuItem())
             Next

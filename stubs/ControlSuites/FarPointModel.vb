@@ -24,8 +24,6 @@ Namespace FarPoint.Win.Spread
     Public Enum ButtonDrawModes
         Always
         CurrentCell
-        CurrentColumn
-        CurrentRow
     End Enum
 
     Public Enum DefaultSpreadSkins
@@ -59,8 +57,6 @@ Namespace FarPoint.Win.Spread
 
     Public Enum PrintType
         All
-        CurrentPage
-        PageRange
     End Enum
 
     Public Enum PrintOrientation
@@ -70,14 +66,12 @@ Namespace FarPoint.Win.Spread
     End Enum
 
     Public Enum PrintHeader
-        Inherit
         Show
         Hide
     End Enum
 
     Public Enum ResetOption
         None
-        Current
         All
     End Enum
 
@@ -88,14 +82,10 @@ Namespace FarPoint.Win.Spread
     End Class
 
     Public Class FpScrollBarButtonCollection
-        Public ReadOnly Property Buttons As String
-
         Public Sub New(buttons As String)
-            Me.Buttons = buttons
         End Sub
     End Class
 
-    ''' <summary> Settings of a scroll bar of FpSpread. </summary>
     Public Class SpreadScrollBar
         Public Property Buttons As FpScrollBarButtonCollection
         Public Property Name As String
@@ -112,63 +102,30 @@ Namespace FarPoint.Win.Spread
         Public Property VisualStyles As VisualStyles
     End Class
 
-    ''' <summary> Defaults of the rows or columns of a sheet or a header (Rows.Default, Columns.Default). </summary>
+    ''' <summary> Defaults of the rows or columns of a sheet or a header. Height (sheet rows only) is
+    ''' the painted row height; talreTia sets it right after the font, which repaints. </summary>
     Public Class AxisDefault
-        Private ReadOnly sheet As SheetView
-        Private mHeight As Single = 20
-
-        Friend Sub New(sheet As SheetView)
-            Me.sheet = sheet
-        End Sub
-
         Public Property VisualStyles As VisualStyles
         Public Property Resizable As Boolean = True
-
-        Public Property Height As Single
-            Get
-                Return mHeight
-            End Get
-            Set(value As Single)
-                mHeight = value
-                sheet.Touch()
-            End Set
-        End Property
+        Public Property Height As Single = 20
     End Class
 
     Public Class AxisInfo
-        Public ReadOnly Property [Default] As AxisDefault
-
-        Friend Sub New(sheet As SheetView)
-            _Default = New AxisDefault(sheet)
-        End Sub
+        Public ReadOnly Property [Default] As New AxisDefault
     End Class
 
     ''' <summary> A header or bar area of a sheet (ColumnHeader, RowHeader, ColumnFooter, FilterBar). </summary>
     Public Class SheetHeader
-        Private ReadOnly sheet As SheetView
-        Private mRowCount As Integer = 1
 
         Friend Sub New(sheet As SheetView)
-            Me.sheet = sheet
             Cells = New Cells(sheet)
-            Columns = New AxisInfo(sheet)
-            Rows = New AxisInfo(sheet)
         End Sub
 
         Public ReadOnly Property Cells As Cells
-        Public ReadOnly Property Columns As AxisInfo
-        Public ReadOnly Property Rows As AxisInfo
+        Public ReadOnly Property Columns As New AxisInfo
+        Public ReadOnly Property Rows As New AxisInfo
         Public ReadOnly Property DefaultStyle As New StyleInfo
-
-        Public Property RowCount As Integer
-            Get
-                Return mRowCount
-            End Get
-            Set(value As Integer)
-                mRowCount = Math.Max(0, value)
-                sheet.Touch()
-            End Set
-        End Property
+        Public Property RowCount As Integer = 1
     End Class
 
     Public Class Cell
@@ -223,7 +180,7 @@ Namespace FarPoint.Win.Spread
 
     Public Class Cells
         Private ReadOnly sheet As SheetView
-        Private ReadOnly map As New Dictionary(Of Long, Cell)
+        Friend ReadOnly map As New Dictionary(Of Long, Cell)
 
         Friend Sub New(sheet As SheetView)
             Me.sheet = sheet
@@ -244,18 +201,12 @@ Namespace FarPoint.Win.Spread
             Return c
         End Function
 
-        ''' <summary> The cell if it was ever made, else Nothing (for painting without growing the map). </summary>
+        ''' <summary> The cell if it was ever made, else Nothing. </summary>
         Friend Function Peek(row As Integer, column As Integer) As Cell
             Dim c As Cell = Nothing
             map.TryGetValue((CLng(row) << 20) Or column, c)
             Return c
         End Function
-
-        Friend ReadOnly Property All As IEnumerable(Of Cell)
-            Get
-                Return map.Values
-            End Get
-        End Property
 
         Friend Sub TrimTo(rows As Integer, columns As Integer)
             For Each c In map.Values.Where(Function(x) x.Row >= rows OrElse x.Column >= columns).ToList()
@@ -404,8 +355,6 @@ Namespace FarPoint.Win.Spread
         Friend Owner As FpSpread
         Friend ReadOnly Sel As New List(Of CellRange)
         Private mRowCount As Integer
-        Private mFrozen As Integer
-        Private mGray As Color = SystemColors.ControlDark
 
         Public Sub New()
             Reset()
@@ -429,12 +378,14 @@ Namespace FarPoint.Win.Spread
         Public ReadOnly Property SheetCornerStyle As StyleInfo
         Public Property ActiveRowIndex As Integer
         Public Property ActiveColumnIndex As Integer
+        Public Property FrozenColumnCount As Integer
+        Public Property GrayAreaBackColor As Color = SystemColors.ControlDark
 
         ''' <summary> Empties the sheet: no rows or columns, one header row, nothing selected. </summary>
         Public Sub Reset()
             _Cells = New Cells(Me)
             _Columns = New Columns(Me)
-            _Rows = New AxisInfo(Me)
+            _Rows = New AxisInfo
             _ColumnHeader = New SheetHeader(Me)
             _RowHeader = New SheetHeader(Me)
             _ColumnFooter = New SheetHeader(Me)
@@ -444,7 +395,7 @@ Namespace FarPoint.Win.Spread
             _FilterBarHeaderStyle = New StyleInfo
             _SheetCornerStyle = New StyleInfo
             mRowCount = 0
-            mFrozen = 0
+            FrozenColumnCount = 0
             ActiveRowIndex = 0
             ActiveColumnIndex = 0
             Sel.Clear()
@@ -469,26 +420,6 @@ Namespace FarPoint.Win.Spread
             Set(value As Integer)
                 Columns.Resize(Math.Max(0, value))
                 Cells.TrimTo(Integer.MaxValue, Columns.Count)
-                Touch()
-            End Set
-        End Property
-
-        Public Property FrozenColumnCount As Integer
-            Get
-                Return mFrozen
-            End Get
-            Set(value As Integer)
-                mFrozen = Math.Max(0, value)
-                Touch()
-            End Set
-        End Property
-
-        Public Property GrayAreaBackColor As Color
-            Get
-                Return mGray
-            End Get
-            Set(value As Color)
-                mGray = value
                 Touch()
             End Set
         End Property
@@ -531,7 +462,7 @@ Namespace FarPoint.Win.Spread
 
         ''' <summary> The top-left header cell (X = column, Y = row) whose span covers header cell (row, column). </summary>
         Friend Function HeaderAnchor(row As Integer, column As Integer) As Point
-            For Each a In ColumnHeader.Cells.All
+            For Each a In ColumnHeader.Cells.map.Values
                 If (a.RowSpan > 1 OrElse a.ColumnSpan > 1) AndAlso a.Row <= row AndAlso row < a.Row + a.RowSpan AndAlso
                    a.Column <= column AndAlso column < a.Column + a.ColumnSpan Then Return New Point(a.Column, a.Row)
             Next
@@ -584,16 +515,7 @@ Namespace FarPoint.Win.Spread
 
     Public Class ScaleRule
         Public Sub New(resetOption As ResetOption, startFactor As Single, endFactor As Single, interval As Single)
-            Me.ResetOption = resetOption
-            Me.StartFactor = startFactor
-            Me.EndFactor = endFactor
-            Me.Interval = interval
         End Sub
-
-        Public ReadOnly Property ResetOption As ResetOption
-        Public ReadOnly Property StartFactor As Single
-        Public ReadOnly Property EndFactor As Single
-        Public ReadOnly Property Interval As Single
     End Class
 
     Public Class SmartPrintRulesCollection
@@ -645,31 +567,24 @@ Namespace FarPoint.Win.Spread
     End Class
 
     Public Class EditorNotifyEventArgs
-        Inherits EventArgs
+        Inherits ChangeEventArgs
 
         Public Sub New(row As Integer, column As Integer, editingControl As Control)
-            Me.Row = row
-            Me.Column = column
+            MyBase.New(row, column)
             Me.EditingControl = editingControl
         End Sub
 
-        Public ReadOnly Property Row As Integer
-        Public ReadOnly Property Column As Integer
         Public ReadOnly Property EditingControl As Control
     End Class
 
     Public Class SubEditorOpeningEventArgs
-        Inherits EventArgs
+        Inherits ChangeEventArgs
 
         Public Sub New(row As Integer, column As Integer, subEditor As Control)
-            Me.Row = row
-            Me.Column = column
+            MyBase.New(row, column)
             Me.SubEditor = subEditor
         End Sub
 
-        Public ReadOnly Property Row As Integer
-        Public ReadOnly Property Column As Integer
         Public ReadOnly Property SubEditor As Control
-        Public Property Cancel As Boolean
     End Class
 End Namespace

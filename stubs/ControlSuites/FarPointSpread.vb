@@ -14,13 +14,12 @@ Namespace FarPoint.Win.Spread
         Inherits Control
         Implements ISupportInitialize
 
-        ''' <summary> Raised on mouse down of a left or right click on a cell, a column header or a row header. </summary>
+        ' CellClick: mouse down of a left or right click on a cell or header. Change: the user committed an
+        ' edit that changed a cell. ComboCloseUp: an item was picked in a GcComboBoxCellType cell's list (the
+        ' cell already holds its text). SubEditorOpening is never raised.
         Public Event CellClick As EventHandler(Of CellClickEventArgs)
-        ''' <summary> Raised when the user commits an edit that changed a cell. </summary>
         Public Event Change As EventHandler(Of ChangeEventArgs)
-        ''' <summary> Raised when an item is picked in a GcComboBoxCellType cell's list; the cell already holds its text. </summary>
         Public Event ComboCloseUp As EventHandler(Of EditorNotifyEventArgs)
-        ''' <summary> Declared only; never raised. </summary>
         Public Event SubEditorOpening As EventHandler(Of SubEditorOpeningEventArgs)
 
         Private Const RowHeaderWidth As Integer = 40
@@ -33,7 +32,6 @@ Namespace FarPoint.Win.Spread
         Private edRow, edCol, edIndex As Integer
         Private edOld As String
         Private edPicked As Boolean
-        Private mBorder As BorderStyle = BorderStyle.FixedSingle
 
         Public Sub New()
             Sheets = New SheetViewCollection(Me)
@@ -54,18 +52,8 @@ Namespace FarPoint.Win.Spread
         Public Property Skin As DefaultSpreadSkins
         Public Property VerticalScrollBarPolicy As ScrollBarPolicy
         Public Property HorizontalScrollBarPolicy As ScrollBarPolicy
-        ''' <summary> Path of the file the last PrintSheet wrote. </summary>
         Public ReadOnly Property LastPrintFile As String
-
-        Public Property BorderStyle As BorderStyle
-            Get
-                Return mBorder
-            End Get
-            Set(value As BorderStyle)
-                mBorder = value
-                Invalidate()
-            End Set
-        End Property
+        Public Property BorderStyle As BorderStyle = BorderStyle.FixedSingle
 
         Public Property ActiveSheet As SheetView
             Get
@@ -77,10 +65,10 @@ Namespace FarPoint.Win.Spread
             End Set
         End Property
 
-        Public Sub SetViewportLeftColumn(rowViewportIndex As Integer, columnViewportIndex As Integer, column As Integer)
+        Public Sub SetViewportLeftColumn(rowViewport As Integer, columnViewport As Integer, column As Integer)
         End Sub
 
-        Public Sub SetActiveViewport(rowViewportIndex As Integer, columnViewportIndex As Integer, viewportIndex As Integer)
+        Public Sub SetActiveViewport(rowViewport As Integer, columnViewport As Integer, viewport As Integer)
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
@@ -90,10 +78,9 @@ Namespace FarPoint.Win.Spread
             Invalidate()
         End Sub
 
-#Region "Printing"
         ''' <summary> Stands in for the printer: writes the page (PrintInfo.Header, orientation, the visible
-        ''' columns' header rows and every row's visible cells, tab-separated) to a UTF-8 text file under
-        ''' %TEMP%/talreTia-print/ and sets LastPrintFile. </summary>
+        ''' columns' header rows and every row's visible cells, tab-separated) to a UTF-8 file in
+        ''' %TEMP%/talreTia-print/, whose path goes to LastPrintFile. </summary>
         Public Sub PrintSheet(sheetIndex As Integer)
             Dim s = Sheets(sheetIndex)
             Dim info = If(s.PrintInfo, New PrintInfo)
@@ -122,9 +109,7 @@ Namespace FarPoint.Win.Spread
             _LastPrintFile = file
             Console.WriteLine("printed to " & file)
         End Sub
-#End Region
 
-#Region "Layout"
         Private Structure ColPos
             Dim Col, X, W As Integer
         End Structure
@@ -227,9 +212,7 @@ Namespace FarPoint.Win.Spread
             value = Math.Max(0, Math.Min(value, b.Maximum))
             If b.Value <> value Then b.Value = value
         End Sub
-#End Region
 
-#Region "Painting"
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             Dim s = ActiveSheet, g = e.Graphics
             g.Clear(If(s Is Nothing, SystemColors.ControlDark, s.GrayAreaBackColor))
@@ -317,9 +300,7 @@ Namespace FarPoint.Win.Spread
             ' General: numbers right, text left.
             Return If(value IsNot Nothing AndAlso Not TypeOf value Is String AndAlso IsNumeric(value), TextFormatFlags.Right, TextFormatFlags.Left)
         End Function
-#End Region
 
-#Region "Mouse and keys"
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             EndEdit(True)
             Focus()
@@ -368,7 +349,7 @@ Namespace FarPoint.Win.Spread
         Protected Overrides Sub OnMouseDoubleClick(e As MouseEventArgs)
             MyBase.OnMouseDoubleClick(e)
             Dim r, c As Integer
-            If e.Button = MouseButtons.Left AndAlso HitTest(e.X, e.Y, r, c) = 1 Then StartEdit(r, c)
+            If ActiveSheet IsNot Nothing AndAlso e.Button = MouseButtons.Left AndAlso HitTest(e.X, e.Y, r, c) = 1 Then StartEdit(r, c)
         End Sub
 
         Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
@@ -432,9 +413,7 @@ Namespace FarPoint.Win.Spread
             e.Handled = True
             StartEdit(s.ActiveRowIndex, s.ActiveColumnIndex, e.KeyChar.ToString())
         End Sub
-#End Region
 
-#Region "Editing"
         Private Function CellTypeAt(r As Integer, c As Integer) As CT.BaseCellType
             Dim s = ActiveSheet
             If c < 0 OrElse c >= s.ColumnCount Then Return Nothing
@@ -541,6 +520,5 @@ Namespace FarPoint.Win.Spread
                                           End Sub))
             Invalidate()
         End Sub
-#End Region
     End Class
 End Namespace

@@ -54,6 +54,8 @@ Friend Module TestScreen
             If text IsNot Nothing Then
                 Messages.Add(text.GetValue(f))
                 f.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.Yes)
+            ElseIf Answers.Count > 0 AndAlso TypeOf Answers.Peek() Is Action(Of Form) Then
+                f.BeginInvoke(Answers.Dequeue(), f)
             ElseIf Answers.Count > 0 AndAlso TypeOf Answers.Peek() Is String Then
                 Messages.Add(f.Text)
                 AllControls(f).OfType(Of TextBox).First().Text = Answers.Dequeue()
@@ -84,22 +86,39 @@ Friend Module TestScreen
         Throw New InvalidOperationException($"cell {row},{col} not on screen")
     End Function
 
-    ''' <summary> A click of the mouse on a cell; toRow drags the left button down to another row of the column. </summary>
+    ''' <summary> A click of the mouse on a cell; toRow then extends a block down to that row with Shift+Down. </summary>
     Sub ClickCell(spread As Control, row As Integer, col As Integer, Optional button As MouseButtons = MouseButtons.Left, Optional toRow As Integer = -1)
         Dim p = CellPoint(spread, row, col)
         Call_(spread, "OnMouseDown", New MouseEventArgs(button, 1, p.X, p.Y, 0))
-        If toRow >= 0 Then
-            Dim q = CellPoint(spread, toRow, col)
-            Call_(spread, "OnMouseMove", New MouseEventArgs(button, 0, q.X, q.Y, 0))
-        End If
         Call_(spread, "OnMouseUp", New MouseEventArgs(button, 1, p.X, p.Y, 0))
         Application.DoEvents()
+        For r = row + 1 To toRow
+            Call_(spread, "EndEdit", False)
+            Call_(spread, "OnKeyDown", New KeyEventArgs(Keys.Shift Or Keys.Down))
+        Next
     End Sub
 
     ''' <summary> A right-click on a cell, then a pick of the menu item with that text. </summary>
     Sub PickMenu(spread As Control, row As Integer, col As Integer, itemText As String)
         ClickCell(spread, row, col, MouseButtons.Right)
         spread.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = itemText).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary> Types text into a cell's editor and commits it, as Enter does. </summary>
+    Sub TypeInto(spread As Control, row As Integer, col As Integer, text As String)
+        ClickCell(spread, row, col)
+        Call_(spread, "StartEdit", row, col, text)
+        Call_(spread, "EndEdit", True)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary> Picks the item with that text from the drop-down of the diet cell editor that a click opened. </summary>
+    Sub PickFromDropDown(spread As Control, row As Integer, col As Integer, itemText As String)
+        ClickCell(spread, row, col)
+        Dim combo = spread.Controls.OfType(Of ComboBox).First(Function(c) c.Visible)
+        combo.SelectedIndex = Enumerable.Range(0, combo.Items.Count).First(Function(i) combo.GetItemText(combo.Items(i)) = itemText)
+        Call_(combo, "OnSelectionChangeCommitted", EventArgs.Empty)
         Application.DoEvents()
     End Sub
 
