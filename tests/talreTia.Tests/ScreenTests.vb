@@ -30,6 +30,23 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub TheStartRefusesAnUnknownUserAndOpensTheHanbangSide()
+        Dim form = OpenScreen(userId:="nobody")
+        Assert.Null(form)
+        Assert.Equal("등록되지 않은 사용자입니다. (nobody)", Messages.Single())
+        CloseScreen(form)
+        form = OpenScreen("INSERT INTO ipwon (iw_chart, iw_suname, iw_yuhyung, iw_bscode, iw_ibymd, iw_doctor) VALUES ('1005', '한환자', '01', '1010201', '20200101', '81');", yangHan:="2")
+        Try
+            Assert.StartsWith("한방식이등록", form.Text)
+            Assert.Equal({"00 전체", "81 박한방"}, form.cmbJinchal.Items.Cast(Of KeyValuePair(Of String, String)).Select(Function(kv) kv.Value))
+            Assert.Equal("1005", Cell(form, 0, "차트번호"))
+            Assert.Equal(1, form.sprList.Sheets(0).RowCount)
+        Finally
+            CloseScreen(form)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AWardUserIsLockedToTheirWard()
         Dim form = OpenScreen(userId:="w1")
         Try

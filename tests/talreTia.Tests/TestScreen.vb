@@ -35,15 +35,15 @@ Friend Module TestScreen
         Answers.Clear()
         answerTimer = New Timer With {.Interval = 30, .Enabled = True}
         Dim form = talreTia.Program.CreateScreen({userId, yangHan})
-        form.Show()
+        form?.Show()
         Application.DoEvents()
         Return form
     End Function
 
     Sub CloseScreen(form As Form)
         answerTimer.Dispose()
-        form.Close()
-        form.Dispose()
+        form?.Close()
+        form?.Dispose()
         myCon.Close()
     End Sub
 
