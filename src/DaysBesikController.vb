@@ -26,11 +26,7 @@ Friend Class DaysBesikController
         Dim station As String = csCombo.SelectedValue(_form.cmbStation) & ""
         If station <> "" AndAlso station <> "00" Then
             Dim sql As String = " SELECT bsb_ward FROM bsbase WHERE bsb_index = '2' AND bsb_station = @station ORDER BY bsb_ward "
-            Dim dt As New DataTable
-            Using reader = myCon.ExecuteReader(sql, New With {station})
-                dt.Load(reader)
-            End Using
-            For Each row As DataRow In dt.Rows
+            For Each row As DataRow In QueryTable(sql, New With {station}).Rows
                 dic.Add(Trim(row("bsb_ward")), Trim(row("bsb_ward")) & "호")
             Next
         End If

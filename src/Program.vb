@@ -16,10 +16,7 @@ Module Program
         WSREC.Setup231 = My.Settings.Setup231
 
         Dim userId As String = If(args.Length > 0, args(0), "")
-        Dim dt As New DataTable
-        Using reader = myCon.ExecuteReader("SELECT us_id, us_name, us_bu, us_jinchal, us_aprint FROM userlist WHERE us_id = @userId", New With {userId})
-            dt.Load(reader)
-        End Using
+        Dim dt As DataTable = QueryTable("SELECT us_id, us_name, us_bu, us_jinchal, us_aprint FROM userlist WHERE us_id = @userId", New With {userId})
         If dt.Rows.Count = 0 Then
             Msg("등록되지 않은 사용자입니다. (" & userId & ")")
             Return Nothing

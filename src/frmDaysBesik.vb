@@ -137,10 +137,7 @@ Partial Public Class frmDaysBesik
         If room <> "" AndAlso room <> "00" Then Sql &= " AND SUBSTRING(iw_bscode, 4, 4) = @room "
         If doctor <> "" AndAlso doctor <> "00" Then Sql &= " AND iw_doctor = @doctor "
         Sql &= " ORDER BY iw_bscode, iw_chart "
-        Dim dT As New DataTable
-        Using reader = myCon.ExecuteReader(Sql, New With {.ymd = SearchYmd, .saup = Strings.Left(cmbSaup.Text, 2), station, room, doctor})
-            dT.Load(reader)
-        End Using
+        Dim dT As DataTable = QueryTable(Sql, New With {.ymd = SearchYmd, .saup = Strings.Left(cmbSaup.Text, 2), station, room, doctor})
 
         Dim codeTable As DataTable = GetDataTable_BesikCode()
         Dim bcDisp As New BesikCodeData.Display(codeTable)

@@ -28,7 +28,6 @@ Namespace pelnodexModCommon
         ''' <summary> The workstation the program runs on. </summary>
         Public Structure WKSRecord
             Dim ComName As String
-            Dim IP As String
         End Structure
 
         Public Structure userRecord
@@ -87,7 +86,7 @@ Namespace pelnodexModCommon
         End Function
 
         ''' <summary> Reads sql with param's properties as @parameters from the program's database. </summary>
-        Friend Function QueryTable(sql As String, param As Object) As DataTable
+        Public Function QueryTable(sql As String, param As Object) As DataTable
             UseDb(myCon, WSREC.DBDir)
             Dim dt As New DataTable
             Using rd = myCon.ExecuteReader(sql, param, TranOf(myCon))
