@@ -183,7 +183,7 @@ Partial Public Class frmDaysBesik
                 .Cells(row, .Columns("점심처리자").Index).Value = bR.Lunch.DataExisitingInUser
                 .Cells(row, .Columns("저녁처리자").Index).Value = bR.Dinner.DataExisitingInUser
                 .Cells(row, .Columns("기타처리자").Index).Value = bR.Etc.DataExisitingInUser
-                .Cells(row, .Columns("총칼로리").Index).Value = Val(bR.Breakfast.Calory) + Val(bR.Lunch.Calory) + Val(bR.Dinner.Calory) + Val(bR.Etc.Calory)
+                totalCalory(row, .Columns("아침칼로리").Index)
                 .Cells(row, .Columns("blAuto").Index).Value = bR.BlAuto
                 .Cells(row, 0).Tag = bR
                 .Cells(row, 1).Tag = bR
