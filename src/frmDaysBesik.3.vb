@@ -63,7 +63,7 @@ WHERE bl_auto = {auto}"
 		mTgb2 = Format(Date.Now, "yyyy-MM-dd")
 		mTgb3 = Format(Val(GetYmd), "0000년 00월 00일")
 		mTgb4 = " 배 식 명 단 "
-		If Trim(mTgb7) = "" Then mTgb7 = "전체" Else mTgb7 = cmbStation.Text
+		If csCombo.SelectedValue(cmbStation) & "" = "00" Then mTgb7 = "전체" Else mTgb7 = cmbStation.Text
 
 		mTgb = "/fn""돋움""/fz""16""/fb1/fi0/fu1/fk0/fs1"
 		Dim mTgb9 As String = "/fn""돋움""/fz""10""/fb1/fi0/fu0/fk0/fs2"

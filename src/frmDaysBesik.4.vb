@@ -300,8 +300,8 @@ Partial Public Class frmDaysBesik
             If .SelectionCount > 0 AndAlso (.SelectionCount > 1 Or .GetSelection(0).RowCount > 1) Then
                 For Row As Integer = 0 To .RowCount - 1
                     Dim BR As New BesikRecord
-                    If TypeOf .Cells(Row, 0).Tag Is BesikRecord Then
-                        BR = CType(.Cells(Row, 0).Tag, BesikRecord)
+                    If TypeOf .Cells(Row, 1).Tag Is BesikRecord Then
+                        BR = CType(.Cells(Row, 1).Tag, BesikRecord)
                     End If
                     ' A row is changed only if it has the type the menu was built for, its meal is
                     ' not check-completed, and it is selected in the active column.
@@ -322,8 +322,8 @@ Partial Public Class frmDaysBesik
                 '단일 행일 경우
                 Dim BR As New BesikRecord
 
-                If TypeOf .Cells(.ActiveRowIndex, 0).Tag Is BesikRecord Then
-                    BR = CType(.Cells(.ActiveRowIndex, 0).Tag, BesikRecord)
+                If TypeOf .Cells(.ActiveRowIndex, 1).Tag Is BesikRecord Then
+                    BR = CType(.Cells(.ActiveRowIndex, 1).Tag, BesikRecord)
                 End If
 
                 If Not IsNutritionRoomCheckCompleted(BR, GCol) Then

@@ -184,7 +184,7 @@ Partial Public Class frmDaysBesik
                 .Cells(row, .Columns("저녁처리자").Index).Value = bR.Dinner.DataExisitingInUser
                 .Cells(row, .Columns("기타처리자").Index).Value = bR.Etc.DataExisitingInUser
                 totalCalory(row, .Columns("아침칼로리").Index)
-                .Cells(row, .Columns("blAuto").Index).Value = bR.BlAuto
+                .Cells(row, .Columns("blAuto").Index).Value = If(bR.Ymd <> "" AndAlso bR.Ymd <> SearchYmd, "0", bR.BlAuto)
                 .Cells(row, 0).Tag = bR
                 .Cells(row, 1).Tag = bR
             Next
@@ -209,6 +209,7 @@ Partial Public Class frmDaysBesik
         Else
             Exit Sub
         End If
+        last.Chk = "0"
         bR.Breakfast = last
         bR.Lunch = last
         bR.Dinner = last

@@ -69,10 +69,13 @@ INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_d_gubun, bl_d_name
         Try
             Assert.Equal({"취소", "일괄선택(일반)", "일반밥", "죽", "선택-당뇨식"}, MenuTexts(form, 0, "아침식이").Take(5))
             Assert.Equal({"취소", "일괄선택(일반)", "보호자밥"}, MenuTexts(form, 0, "아침보호자"))
+            ' Each pick keeps the row's earlier picks, from the drop-down or the menu.
+            PickFromDropDown(form.sprList, 2, Col(form, "점심식이"), "일반밥")
             PickMenu(form.sprList, 2, Col(form, "저녁식이"), "죽")
             Assert.Equal("죽", Cell(form, 2, "저녁식이"))
+            PickMenu(form.sprList, 2, Col(form, "아침식이"), "죽")
             form.btnSave.PerformClick()
-            Assert.Equal({"01002", "죽"}, Db("SELECT bl_d_gubun, bl_d_name FROM besiklist WHERE bl_chart = '1003'").Rows(0).ItemArray.Select(Function(o) o.ToString()))
+            Assert.Equal({"01002", "01001", "01002", "죽"}, Db("SELECT bl_b_gubun, bl_l_gubun, bl_d_gubun, bl_d_name FROM besiklist WHERE bl_chart = '1003'").Rows(0).ItemArray.Select(Function(o) o.ToString()))
         Finally
             CloseScreen(form)
         End Try
@@ -82,10 +85,11 @@ INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_d_gubun, bl_d_name
     Public Sub ABlockGetsTheDietOnlyInRowsOfTheSameTypeNotChecked()
         Dim form = OpenScreen(Rows)
         Try
+            PickFromDropDown(form.sprList, 1, Col(form, "아침식이"), "일반밥")
             ClickCell(form.sprList, 0, Col(form, "점심식이"), toRow:=2)
             PickMenu(form.sprList, 0, Col(form, "점심식이"), "죽")
             Assert.Equal({"일반밥", "죽", ""}, Enumerable.Range(0, 3).Select(Function(r) Cell(form, r, "점심식이")))
-            Assert.Equal("01002", form.sprList.Sheets(0).Cells(1, 1).Tag.Lunch.Gubun)
+            Assert.Equal({"01002", "01001"}, {form.sprList.Sheets(0).Cells(1, 1).Tag.Lunch.Gubun, form.sprList.Sheets(0).Cells(1, 1).Tag.Breakfast.Gubun})
         Finally
             CloseScreen(form)
         End Try
@@ -138,6 +142,9 @@ INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_d_gubun, bl_d_name
             Assert.Equal({"01001", "", "0"}, Db("SELECT bl_b_gubun, bl_b_bgubun, bl_b_cancel FROM besiklist WHERE bl_auto = 7").Rows(0).ItemArray.Select(Function(o) o.ToString()))
             Assert.Contains("|bl_b_bgubun=|", Value("SELECT cl_data FROM cslog WHERE cl_kind = 'Update' AND cl_user = 'u1'"))
             Assert.Equal("", Cell(form, 0, "아침보호자"))
+            ' A row carried from an earlier day has no record of the day: that day's row stays as it is.
+            PickMenu(form.sprList, 1, Col(form, "저녁식이"), "취소")
+            Assert.Equal({"02105", "0"}, Db("SELECT bl_d_gubun, bl_d_cancel FROM besiklist WHERE bl_auto = 8").Rows(0).ItemArray.Select(Function(o) o.ToString()))
         Finally
             CloseScreen(form)
         End Try
@@ -185,12 +192,16 @@ INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_d_gubun, bl_d_name
             Assert.Contains("Orientation: Landscape", page)
             Assert.Contains(" 배 식 명 단 ", page)
             Assert.Contains("김환자", page)
+            Assert.Contains("병동:전체", page)
+            csCombo.SelectedValue(form.cmbStation) = "101"
+            form.btnSearch.PerformClick()
             Call_(form.btnPrint, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, form.btnPrint.Width - 3, 5, 0))
             Call_(form.btnPrint, "OnClick", EventArgs.Empty)
             Dim strip As ContextMenuStrip = form.popPrint.GetType().GetField("_strip", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form.popPrint)
             strip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "저녁출력").PerformClick()
             page = IO.File.ReadAllText(form.sprList.LastPrintFile)
             Assert.Contains("Orientation: Portrait", page)
+            Assert.Contains("병동:101 본관", page)
             Assert.Contains("당뇨식", page)
             Assert.DoesNotContain("일반밥", page)
             Assert.True(form.sprList.Sheets(0).Columns(Col(form, "아침식이")).Visible)

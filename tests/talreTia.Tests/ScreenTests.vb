@@ -64,8 +64,8 @@ Public Class ScreenTests
         Dim form = OpenScreen($"
 INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_b_gubun, bl_b_name, bl_b_calory, bl_b_inuser, bl_l_bgubun, bl_l_bname, bl_l_calory, bl_l_inuser)
  VALUES (7, '01', '1001', '{Today()}', '01001', '옛이름', '600', 'u1', '07001', '보호자밥', '700', 'u2');
-INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_l_gubun, bl_l_name, bl_l_calory, bl_d_gubun, bl_d_name, bl_d_calory, bl_d_inuser)
- VALUES (8, '01', '1002', '{Format(Date.Now.AddDays(-3), "yyyyMMdd")}', '01001', '일반밥', '600', '02105', '당뇨식', '500', 'u2');")
+INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_l_gubun, bl_l_name, bl_l_calory, bl_d_gubun, bl_d_name, bl_d_calory, bl_d_inuser, bl_d_chk)
+ VALUES (8, '01', '1002', '{Format(Date.Now.AddDays(-3), "yyyyMMdd")}', '01001', '일반밥', '600', '02105', '당뇨식', '500', 'u2', '1');")
         Try
             Dim r = Row(form, "1001")
             Assert.Equal({"일반밥", "01001", "600", "u1", "보호자밥", "07001", "700", "u2", "1300", "7"},
@@ -74,9 +74,9 @@ INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_l_gubun, bl_l_name
                           Cell(form, r, "총칼로리"), Cell(form, r, "blAuto")})
             r = Row(form, "1002")
             For Each meal In {"아침", "점심", "저녁"}
-                Assert.Equal({"당뇨식", "02105", "500", ""}, {Cell(form, r, meal & "식이"), Cell(form, r, meal & "식이코드"), Cell(form, r, meal & "칼로리"), Cell(form, r, meal & "처리자")})
+                Assert.Equal({"당뇨식", "02105", "500", "", "0"}, {Cell(form, r, meal & "식이"), Cell(form, r, meal & "식이코드"), Cell(form, r, meal & "칼로리"), Cell(form, r, meal & "처리자"), Cell(form, r, meal & "C")})
             Next
-            Assert.Equal({"1500", "8"}, {Cell(form, r, "총칼로리"), Cell(form, r, "blAuto")})
+            Assert.Equal({"1500", "0"}, {Cell(form, r, "총칼로리"), Cell(form, r, "blAuto")})
             r = Row(form, "1003")
             Assert.Equal({"", "0", ""}, {Cell(form, r, "아침식이"), Cell(form, r, "총칼로리"), Cell(form, r, "blAuto")})
         Finally
@@ -116,7 +116,7 @@ INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_d_gubun, bl_d_name
         Try
             Assert.Equal("", Cell(form, 0, "저녁식이"))
             form.chkPrevDay.Checked = True
-            Assert.Equal({"죽", "죽", "죽", "4"}, {Cell(form, 0, "아침식이"), Cell(form, 0, "점심식이"), Cell(form, 0, "저녁식이"), Cell(form, 0, "blAuto")})
+            Assert.Equal({"죽", "죽", "죽", "0"}, {Cell(form, 0, "아침식이"), Cell(form, 0, "점심식이"), Cell(form, 0, "저녁식이"), Cell(form, 0, "blAuto")})
         Finally
             CloseScreen(form)
         End Try
