@@ -13,7 +13,7 @@ Partial Public Class frmDaysBesik
     Friend YangHanCode As String
 
     Private Sub FoodSave()
-        If Val(SearchYmd) - Val(Format(Date.Now, "yyyyMMdd")) >= 7 Then
+        If Date.ParseExact(SearchYmd, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture).Subtract(Date.Today).Days >= 7 Then
             If Msg("저장할 날짜가 현재날짜와 차이가 많이납니다. 계속 진행하시겠습니까?" & vbCrLf & vbCrLf & " ▶ 입력일: " & Format(Val(SearchYmd), "0000년 00월 00일"), MessageBoxButtons.YesNo) = DialogResult.No Then Exit Sub
         End If
         Dim Saup = Strings.Left(cmbSaup.Text, 2)
@@ -258,8 +258,8 @@ ChangedCheck:
 
                 WhereAutoValue = blAutoSeek(Saup, ChartRec.Chart, SearchYmd)
                 If WhereAutoValue = 0 Then
-                    sValue = String.Format(vbCrLf & "IF EXISTS(SELECT 1 FROM besiklist WHERE bl_saup = '{0}' AND bl_chart = '{1}' AND bl_ymd = '{2}') = 0 THEN" & vbCrLf & "    REPLACE INTO besiklist(" & vbCrLf & "      bl_auto, bl_yh, bl_saup, bl_chart, bl_ymd, bl_bscode, bl_suname, bl_sex, bl_nai" & vbCrLf & "    , bl_b_chk, bl_b_gubun, bl_b_name, bl_b_bgubun, bl_b_bname, bl_b_calory, bl_b_inuser, bl_b_indate, bl_b_upuser" & vbCrLf & "    , bl_b_update, bl_b_user, bl_b_date, bl_b_cancel, bl_b_causer, bl_b_cadate, bl_b_memo" & vbCrLf & "    , bl_l_chk, bl_l_gubun, bl_l_name, bl_l_bgubun, bl_l_bname, bl_l_calory, bl_l_inuser, bl_l_indate, bl_l_upuser" & vbCrLf & "    , bl_l_update, bl_l_user, bl_l_date, bl_l_cancel, bl_l_causer, bl_l_cadate, bl_l_memo" & vbCrLf & "    , bl_d_chk, bl_d_gubun, bl_d_name, bl_d_bgubun, bl_d_bname, bl_d_calory, bl_d_inuser, bl_d_indate, bl_d_upuser" & vbCrLf & "    , bl_d_update, bl_d_user, bl_d_date, bl_d_cancel, bl_d_causer, bl_d_cadate, bl_d_memo" & vbCrLf & "    , bl_k_chk, bl_k_gubun, bl_k_name, bl_k_bgubun, bl_k_bname, bl_k_calory, bl_k_inuser, bl_k_indate, bl_k_upuser" & vbCrLf & "    , bl_k_update, bl_k_user, bl_k_date, bl_k_cancel, bl_k_causer, bl_k_cadate, bl_k_memo" & vbCrLf & "    , bl_etc1, bl_etc2, bl_etc3, bl_etc4, bl_etc5, bl_etc6, bl_etc7, bl_etc8, bl_etc9, bl_etc10 " & vbCrLf & "    ) VALUES ( " & vbCrLf & "    NULL, '{3}', '{4}', '{5}', '{6}', '{7}', '{8}', '{9}', '{10}'" & vbCrLf & "    , '0', '{11}', '{12}', '{13}', '{14}', '{15}'" & vbCrLf & "    , '{16}', DATE_FORMAT(now(),'%Y%m%d%H%i%s'), '', '', '', '', '0', '', '', '{17}'" & vbCrLf & "    , '0', '{18}', '{19}', '{20}', '{21}', '{22}'" & vbCrLf & "    , '{23}', DATE_FORMAT(now(),'%Y%m%d%H%i%s'), '', '', '', '', '0', '', '', '{24}'" & vbCrLf & "    , '0', '{25}', '{26}', '{27}', '{28}', '{29}'" & vbCrLf & "    , '{30}', DATE_FORMAT(now(),'%Y%m%d%H%i%s'), '', '', '', '', '0', '', '', '{31}'" & vbCrLf & "    , '0', '{32}', '{33}', '{34}', '{35}', '{36}'" & vbCrLf & "    , '{37}', DATE_FORMAT(now(),'%Y%m%d%H%i%s'), '', '', '', '', '0', '', '', '{38}'" & vbCrLf & "    , '', '', '', '', '', '', '', '', '', '' " & vbCrLf & "    );" & vbCrLf & "    SELECT LAST_INSERT_ID();" & vbCrLf & "ELSE " & vbCrLf & "    SELECT 0;" & vbCrLf & "END IF ", Saup, ChartRec.Chart, SearchYmd, YangHanCode,
-                                     Saup, ChartRec.Chart, SearchYmd, ChartRec.BsCode, ChartRec.Suname, ChartRec.Sex, ChartRec.Nai,
+                    sValue = String.Format(vbCrLf & "IF EXISTS(SELECT 1 FROM besiklist WHERE bl_saup = '{0}' AND bl_chart = '{1}' AND bl_ymd = '{2}') = 0 THEN" & vbCrLf & "    REPLACE INTO besiklist(" & vbCrLf & "      bl_auto, bl_yh, bl_saup, bl_chart, bl_ymd, bl_bscode, bl_suname, bl_sex, bl_nai" & vbCrLf & "    , bl_b_chk, bl_b_gubun, bl_b_name, bl_b_bgubun, bl_b_bname, bl_b_calory, bl_b_inuser, bl_b_indate, bl_b_upuser" & vbCrLf & "    , bl_b_update, bl_b_user, bl_b_date, bl_b_cancel, bl_b_causer, bl_b_cadate, bl_b_memo" & vbCrLf & "    , bl_l_chk, bl_l_gubun, bl_l_name, bl_l_bgubun, bl_l_bname, bl_l_calory, bl_l_inuser, bl_l_indate, bl_l_upuser" & vbCrLf & "    , bl_l_update, bl_l_user, bl_l_date, bl_l_cancel, bl_l_causer, bl_l_cadate, bl_l_memo" & vbCrLf & "    , bl_d_chk, bl_d_gubun, bl_d_name, bl_d_bgubun, bl_d_bname, bl_d_calory, bl_d_inuser, bl_d_indate, bl_d_upuser" & vbCrLf & "    , bl_d_update, bl_d_user, bl_d_date, bl_d_cancel, bl_d_causer, bl_d_cadate, bl_d_memo" & vbCrLf & "    , bl_k_chk, bl_k_gubun, bl_k_name, bl_k_bgubun, bl_k_bname, bl_k_calory, bl_k_inuser, bl_k_indate, bl_k_upuser" & vbCrLf & "    , bl_k_update, bl_k_user, bl_k_date, bl_k_cancel, bl_k_causer, bl_k_cadate, bl_k_memo" & vbCrLf & "    , bl_etc1, bl_etc2, bl_etc3, bl_etc4, bl_etc5, bl_etc6, bl_etc7, bl_etc8, bl_etc9, bl_etc10 " & vbCrLf & "    ) VALUES ( " & vbCrLf & "    NULL, '{3}', '{4}', '{5}', '{6}', '{7}', {8}, '{9}', '{10}'" & vbCrLf & "    , '0', '{11}', '{12}', '{13}', '{14}', '{15}'" & vbCrLf & "    , '{16}', DATE_FORMAT(now(),'%Y%m%d%H%i%s'), '', '', '', '', '0', '', '', '{17}'" & vbCrLf & "    , '0', '{18}', '{19}', '{20}', '{21}', '{22}'" & vbCrLf & "    , '{23}', DATE_FORMAT(now(),'%Y%m%d%H%i%s'), '', '', '', '', '0', '', '', '{24}'" & vbCrLf & "    , '0', '{25}', '{26}', '{27}', '{28}', '{29}'" & vbCrLf & "    , '{30}', DATE_FORMAT(now(),'%Y%m%d%H%i%s'), '', '', '', '', '0', '', '', '{31}'" & vbCrLf & "    , '0', '{32}', '{33}', '{34}', '{35}', '{36}'" & vbCrLf & "    , '{37}', DATE_FORMAT(now(),'%Y%m%d%H%i%s'), '', '', '', '', '0', '', '', '{38}'" & vbCrLf & "    , '', '', '', '', '', '', '', '', '', '' " & vbCrLf & "    );" & vbCrLf & "    SELECT LAST_INSERT_ID();" & vbCrLf & "ELSE " & vbCrLf & "    SELECT 0;" & vbCrLf & "END IF ", Saup, ChartRec.Chart, SearchYmd, YangHanCode,
+                                     Saup, ChartRec.Chart, SearchYmd, ChartRec.BsCode, "@Suname", ChartRec.Sex, ChartRec.Nai,
                                      bR(0).Gubun, bR(0).Name, bR(0).bGubun, bR(0).bName, SqlStr(bR(0).Calory), bR(0).inUser, SqlStr(bR(0).Memo),
                                      bR(1).Gubun, bR(1).Name, bR(1).bGubun, bR(1).bName, SqlStr(bR(1).Calory), bR(1).inUser, SqlStr(bR(1).Memo),
                                      bR(2).Gubun, bR(2).Name, bR(2).bGubun, bR(2).bName, SqlStr(bR(2).Calory), bR(2).inUser, SqlStr(bR(2).Memo),
@@ -267,23 +267,23 @@ ChangedCheck:
                                      )
 
 
-                    WhereAutoValue = My_SELECT(myCon, sValue, WSREC.DBDir).Rows(0)(0)
+                    WhereAutoValue = QueryTable(sValue, New With {ChartRec.Suname}).Rows(0)(0)
                     If WhereAutoValue = 0 Then GoTo Exit_Row_For
 
                     CsLog.Save(WSREC.DBDir, "besiklist", SaveLogKind.cLog_2001, mUsrR.ID, String.Format("AND bl_auto = {0}", WhereAutoValue))
 
                 Else
-                    If LockYN = False Then
+                    If LockYN = False AndAlso BlAutoValue <> 0 Then
                         sValue = ""
                         sValue = sValue + vbLf & "UPDATE besiklist SET "
                         sValue = sValue & vbLf & "      bl_yh = '" & YangHanCode & "'"
-                        sValue = sValue & vbLf & "    , bl_suname = '" & ChartRec.Suname & "'"
+                        sValue = sValue & vbLf & "    , bl_suname = @Suname"
                         sValue = sValue & vbLf & "    , bl_sex = '" & ChartRec.Sex & "'"
                         sValue = sValue & vbLf & "    , bl_nai = '" & ChartRec.Nai & "'"
                         sValue = sValue & vbLf & "    , bl_bscode = '" & ChartRec.BsCode & "' "
                         sValue = sValue & vbLf & "WHERE bl_auto = " & WhereAutoValue & " "
 
-                        DpExecute(myCon, sValue, , "cs2002")
+                        DpExecute(myCon, sValue, New With {ChartRec.Suname}, "cs2002")
                         GoTo Exit_Row_For
                     End If
 
@@ -291,7 +291,7 @@ ChangedCheck:
 
                     sValue = sValue + vbLf & "UPDATE besiklist SET "
                     sValue = sValue & vbLf & "      bl_yh = '" & YangHanCode & "'"
-                    sValue = sValue & vbLf & "    , bl_suname = '" & ChartRec.Suname & "'"
+                    sValue = sValue & vbLf & "    , bl_suname = @Suname"
                     sValue = sValue & vbLf & "    , bl_sex = '" & ChartRec.Sex & "'"
                     sValue = sValue & vbLf & "    , bl_nai = '" & ChartRec.Nai & "'"
                     sValue = sValue & vbLf & "    , bl_bscode = '" & ChartRec.BsCode & "'"
@@ -407,7 +407,7 @@ ChangedCheck:
 
                     sValue = sValue + vbLf & "WHERE bl_auto = " & WhereAutoValue & " "
 
-                    DpExecute(myCon, sValue, , "cs2002")
+                    DpExecute(myCon, sValue, New With {ChartRec.Suname}, "cs2002")
 
                     ' 로그 추가
                     CsLog.Save(WSREC.DBDir, "besiklist", SaveLogKind.cLog_2002, mUsrR.ID, String.Format("AND bl_auto = {0}", WhereAutoValue))

@@ -415,6 +415,8 @@ Partial Public Class frmDaysBesik
                             .Columns("저녁보호자").Index,
                             .Columns("기타보호자").Index
                             Dim Gubun As String = Strings.Left(Trim(.Columns(e.Column).Tag), 2)
+                            ' A guardian meal leaves the meal's calorie as it is.
+                            Dim Guardian As Boolean = Strings.Right(Trim(.Columns(e.Column).Tag), 3) = "보호자"
                             Dim FoodCode As String = Cellcombo.SelectedValue
                             Dim retCalory As String
                             ' An empty selection clears the cell, the meal's calorie and the
@@ -423,13 +425,13 @@ Partial Public Class frmDaysBesik
                                 .Cells(e.Row, e.Column).Value = ""
                                 ' The first two characters of the column tag, joined with "칼로리",
                                 ' must match an existing calorie column name.
-                                .Cells(e.Row, .Columns(Gubun & "칼로리").Index).Value = ""
+                                If Not Guardian Then .Cells(e.Row, .Columns(Gubun & "칼로리").Index).Value = ""
                                 DataADD(BR, e.Column, "", "")
                                 .Cells(e.Row, 1).Tag = BR
                             Else
                                 '칼로리 가져오기
                                 retCalory = eatCalorySeek(Strings.Left(FoodCode, 2), Mid(FoodCode, 4, 2), SearchYmd)
-                                .Cells(e.Row, .Columns(Gubun & "칼로리").Index).Value = retCalory
+                                If Not Guardian Then .Cells(e.Row, .Columns(Gubun & "칼로리").Index).Value = retCalory
                                 DataADD(BR, e.Column, Cellcombo.SelectedValue, Cellcombo.Text)
                                 .Cells(e.Row, 1).Tag = BR
                             End If
@@ -496,8 +498,9 @@ Partial Public Class frmDaysBesik
         Sql &= " WHERE bc_index = '1' "
         Sql &= " AND bc_gubun = '" & EscapeSqlValue(Gubun) & "' "
         Sql &= " AND bc_secode = '" & EscapeSqlValue(seCode) & "' "
-        ' Only the end date is checked here. When several rows remain, the first one returned is
+        ' The code's period must hold Ymd. When several rows remain, the first one returned is
         ' used. With no rows the calorie is "", which totalCalory reads as 0.
+        Sql &= " AND bc_startymd <= '" & EscapeSqlValue(Ymd) & "' "
         Sql &= " AND bc_endymd > '" & EscapeSqlValue(Ymd) & "' "
         Sql &= " ORDER BY bc_secode ASC "
         dt = My_SELECT(myCon, Sql, WSREC.DBDir)

@@ -70,7 +70,7 @@ Module modDaysBesik
         sql = ""
         sql &= vbLf & "SELECT DISTINCT  doctor_code as Code, doctor_myung as Myung"
         sql &= vbLf & "FROM doctor"
-        sql &= vbLf & "WHERE doctor_jungji = ''"
+        sql &= vbLf & "WHERE 1 = 1"
         ' Codes below '80' are regular doctors and codes from '80' up are Hanbang. All skips this
         ' filter.
         If All = False Then

@@ -10,6 +10,8 @@ INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_b_gubun, bl_b_name
 INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_d_gubun, bl_d_name, bl_d_calory)
  VALUES (8, '01', '1002', '{Format(Date.Now.AddDays(-3), "yyyyMMdd")}', '02105', '당뇨식', '500');"
 
+    Private Const Apostrophe As String = "UPDATE ipwon SET iw_suname = 'O''Neil' WHERE iw_chart IN ('1001', '1002');"
+
     Private Shared Function Col(form As talreTia.frmDaysBesik, tag As String) As Integer
         Return form.sprList.Sheets(0).Columns(tag).Index
     End Function
@@ -30,7 +32,7 @@ INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_d_gubun, bl_d_name
 
     <Fact>
     Public Sub SaveInsertsTheCarriedRowLeavesAnUnchangedOneAndSearchesAgain()
-        Dim form = OpenScreen(Rows)
+        Dim form = OpenScreen(Rows & Apostrophe)
         Try
             form.btnSave.PerformClick()
             Assert.Contains("저장이 완료되었습니다.!!!", Messages)
@@ -38,6 +40,7 @@ INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_d_gubun, bl_d_name
             Assert.Equal({"02105", "02105", "02105", "2"}, Db($"SELECT bl_b_gubun, bl_l_gubun, bl_d_gubun, bl_etc10 FROM besiklist WHERE bl_auto = {auto}").Rows(0).ItemArray.Select(Function(o) o.ToString()))
             Assert.Equal(auto, Cell(form, 1, "blAuto"))
             Assert.Equal("", Value("SELECT bl_b_upuser FROM besiklist WHERE bl_auto = 7"))
+            Assert.Equal({"O'Neil", "O'Neil"}, {Value("SELECT bl_suname FROM besiklist WHERE bl_auto = 7"), Value($"SELECT bl_suname FROM besiklist WHERE bl_auto = {auto}")})
             Assert.Equal("0", Value("SELECT COUNT(*) FROM besiklist WHERE bl_chart = '1003'"))
             Assert.Equal("1", Value($"SELECT COUNT(*) FROM cslog WHERE cl_table = 'besiklist' AND cl_data LIKE '%bl_auto={auto}%'"))
         Finally
@@ -105,9 +108,9 @@ INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_d_gubun, bl_d_name
             PickFromDropDown(form.sprList, 2, Col(form, "아침식이"), "")
             Assert.Equal({"", "", "0"}, {Cell(form, 2, "아침식이"), Cell(form, 2, "아침칼로리"), Cell(form, 2, "총칼로리")})
             Assert.Equal("", form.sprList.Sheets(0).Cells(2, 1).Tag.Breakfast.Gubun)
-            ' A guardian meal sets the meal's calory but leaves the total as it is.
+            ' A guardian meal leaves the meal's calory and the total as they are.
             PickFromDropDown(form.sprList, 0, Col(form, "아침보호자"), "보호자밥")
-            Assert.Equal({"700", "600"}, {Cell(form, 0, "아침칼로리"), Cell(form, 0, "총칼로리")})
+            Assert.Equal({"600", "600"}, {Cell(form, 0, "아침칼로리"), Cell(form, 0, "총칼로리")})
         Finally
             CloseScreen(form)
         End Try
@@ -115,7 +118,7 @@ INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_d_gubun, bl_d_name
 
     <Fact>
     Public Sub CaloryAndMemoByHandChangeTheTotalAndAreSavedAsAChange()
-        Dim form = OpenScreen(Rows)
+        Dim form = OpenScreen(Rows & Apostrophe)
         Try
             Assert.Equal(30, CType(form.sprList.Sheets(0).Columns(Col(form, "아침칼로리")).CellType, ComboBoxCellType).Items.Count(Function(i) i <> ""))
             Assert.Contains("저염", CType(form.sprList.Sheets(0).Columns(Col(form, "아침메모")).CellType, ComboBoxCellType).Items)
@@ -123,8 +126,8 @@ INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_d_gubun, bl_d_name
             Assert.Equal("850", Cell(form, 0, "총칼로리"))
             TypeInto(form.sprList, 0, Col(form, "아침메모"), "저염")
             form.btnSave.PerformClick()
-            Dim r = Db("SELECT bl_b_calory, bl_b_memo, bl_etc1, bl_etc5, bl_etc2, bl_b_upuser FROM besiklist WHERE bl_auto = 7").Rows(0)
-            Assert.Equal({"850", "저염", "1", "0", "u1"}, {r(0), r(1), r(2), r(4), r(5)})
+            Dim r = Db("SELECT bl_b_calory, bl_b_memo, bl_etc1, bl_etc5, bl_etc2, bl_b_upuser, bl_suname FROM besiklist WHERE bl_auto = 7").Rows(0)
+            Assert.Equal({"850", "저염", "1", "0", "u1", "O'Neil"}, {r(0), r(1), r(2), r(4), r(5), r(6)})
             Assert.Equal("식이 : 일반밥  보호자 : 보호자밥  칼로리 : 600  참고 : ", r(3))
         Finally
             CloseScreen(form)

@@ -14,11 +14,13 @@ Public Class ScreenTests
 
     <Fact>
     Public Sub OpensWithEveryComboFilledAndTheDayLoaded()
-        Dim form = OpenScreen()
+        ' 03 stops after today and is listed; 04 stopped yesterday and is not.
+        Dim form = OpenScreen($"INSERT INTO doctor (doctor_code, doctor_myung, doctor_kwamok, doctor_ymd, doctor_jungji) VALUES
+ ('03', '최내과', '03', '20200101', '{Format(Date.Now.AddDays(3), "yyyyMMdd")}'), ('04', '정내과', '04', '20200101', '{Format(Date.Now.AddDays(-1), "yyyyMMdd")}');")
         Try
             Assert.Equal("01 사업자", form.cmbSaup.Text)
             Assert.Equal(3, form.cmbStation.Items.Count)
-            Assert.Equal({"00 전체", "01 김내과", "02 이외과"}, form.cmbJinchal.Items.Cast(Of KeyValuePair(Of String, String)).Select(Function(kv) kv.Value))
+            Assert.Equal({"00 전체", "01 김내과", "02 이외과", "03 최내과"}, form.cmbJinchal.Items.Cast(Of KeyValuePair(Of String, String)).Select(Function(kv) kv.Value))
             Assert.Contains(Date.Now.Year + 1 & "년", form.cmbYear.Items.Cast(Of Object).Select(Function(o) o.ToString()))
             Assert.Equal(Date.Now.Year & "년", form.cmbYear.Text)
             Assert.Equal(Date.Today, form.DateInput.Value.Date)
@@ -117,6 +119,9 @@ INSERT INTO besiklist (bl_auto, bl_saup, bl_chart, bl_ymd, bl_d_gubun, bl_d_name
             Assert.Equal("", Cell(form, 0, "저녁식이"))
             form.chkPrevDay.Checked = True
             Assert.Equal({"죽", "죽", "죽", "0"}, {Cell(form, 0, "아침식이"), Cell(form, 0, "점심식이"), Cell(form, 0, "저녁식이"), Cell(form, 0, "blAuto")})
+            ' Saved, the meals shown go into the day's row.
+            form.btnSave.PerformClick()
+            Assert.Equal({"01002", "01002", "01002", "0"}, Db("SELECT bl_b_gubun, bl_l_gubun, bl_d_gubun, bl_b_cancel FROM besiklist WHERE bl_auto = 5").Rows(0).ItemArray.Select(Function(o) o.ToString()))
         Finally
             CloseScreen(form)
         End Try
