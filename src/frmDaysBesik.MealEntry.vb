@@ -1,6 +1,6 @@
-Imports cspModCommon.modCommon
-Imports cspModCommon.clsSpread
-Imports cspModComSpread.modComSpread
+Imports pelnodexModCommon.modCommon
+Imports pelnodexModCommon.clsSpread
+Imports pelnodexModComSpread.modComSpread
 Imports DevComponents.DotNetBar
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
@@ -10,7 +10,7 @@ Imports FarPoint.Win
 Imports MySql.Data.MySqlClient
 
 
-Imports cspModCommon
+Imports pelnodexModCommon
 Partial Public Class frmDaysBesik
     Inherits DevExpress.XtraEditors.XtraForm
 

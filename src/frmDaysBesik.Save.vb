@@ -1,10 +1,10 @@
 Option Strict Off
 Option Explicit On
 
-Imports cspModCommon
-Imports cspModCommon.modCommon
-Imports cspModComSpread.modComSpread
-Imports cspVarSetup.clsVarSetup
+Imports pelnodexModCommon
+Imports pelnodexModCommon.modCommon
+Imports pelnodexModComSpread.modComSpread
+Imports pelnodexVarSetup.clsVarSetup
 
 Partial Public Class frmDaysBesik
     Inherits DevExpress.XtraEditors.XtraForm
