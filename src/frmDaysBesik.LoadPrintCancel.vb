@@ -95,10 +95,8 @@ WHERE bl_auto = {auto}"
 		' wide. PagesTall 1000 leaves the height effectively unbounded.
 		rul.Add(New ScaleRule(ResetOption.All, 1.0F, 0.3F, 0.01F))
 		printinfo.SmartPrintRules = rul
-		printinfo.SmartPrintRules = rul
 		printinfo.SmartPrintPagesWide = 1
 		printinfo.SmartPrintPagesTall = 1000
-		printinfo.UseSmartPrint = True
 		sprList.Sheets(0).PrintInfo = printinfo
 		sprList.SafePrint(sprList, 0)
 	End Sub

@@ -96,7 +96,7 @@ Partial Public Class frmDaysBesik
 
                     ContextMenuBar1.Tag = ""
                     ' The menu is cleared first, so columns not matched below get no context menu.
-                    CType(ContextMenuBar1, DevComponents.DotNetBar.ContextMenuBar).SetContextMenuEx(sprList, Nothing)
+                    ContextMenuBar1.SetContextMenuEx(sprList, Nothing)
                     Select Case e.Column
                         '컨텍스트 메뉴
                         Case .Columns("아침메모").Index, .Columns("점심메모").Index,
@@ -104,7 +104,7 @@ Partial Public Class frmDaysBesik
                             ' The clicked column index is kept in Tag. FoodInput reads it back
                             ' with Val, which gives 0 if Tag is empty.
                             ContextMenuBar1.Tag = e.Column
-                            CType(ContextMenuBar1, DevComponents.DotNetBar.ContextMenuBar).SetContextMenuEx(sprList, POP_MENU)
+                            ContextMenuBar1.SetContextMenuEx(sprList, POP_MENU)
                         '컨텍스트 메뉴
                         Case .Columns("아침식이").Index, .Columns("아침보호자").Index,
                             .Columns("점심식이").Index, .Columns("점심보호자").Index,
@@ -125,7 +125,7 @@ Partial Public Class frmDaysBesik
                                 End If
 
                                 ContextMenuBar1.Tag = e.Column
-                                CType(ContextMenuBar1, DevComponents.DotNetBar.ContextMenuBar).SetContextMenuEx(sprList, pop_MenuCode)
+                                ContextMenuBar1.SetContextMenuEx(sprList, pop_MenuCode)
                             End If
                     End Select
                 End If
@@ -393,13 +393,11 @@ Partial Public Class frmDaysBesik
         End If
     End Sub
     Private Sub sprList_ComboCloseUp(sender As Object, e As EditorNotifyEventArgs) Handles sprList.ComboCloseUp
-        Dim DCom As GrapeCity.Win.Spread.InputMan.CellType.GcComboBoxEditingControl
         Dim Cellcombo As GrapeCity.Win.Spread.InputMan.CellType.GcComboBox
 
         ' Only GcComboBox editors are handled. Other cell editors do nothing here.
-        If TypeOf CType(e.EditingControl, Object) Is GrapeCity.Win.Spread.InputMan.CellType.GcComboBoxEditingControl Then
-            DCom = CType(e.EditingControl, GrapeCity.Win.Spread.InputMan.CellType.GcComboBoxEditingControl)
-            Cellcombo = DCom
+        If TypeOf e.EditingControl Is GrapeCity.Win.Spread.InputMan.CellType.GcComboBoxEditingControl Then
+            Cellcombo = CType(e.EditingControl, GrapeCity.Win.Spread.InputMan.CellType.GcComboBoxEditingControl)
             With sprList.Sheets(0)
                 ' Rows without a record in column 1's tag are ignored.
                 If TypeOf .Cells(e.Row, 1).Tag Is BesikRecord Then
