@@ -29,26 +29,26 @@ WHERE bl_auto = {auto}"
 	Sub mPrint(withoutGubun As String)
 		Dim printinfo As FarPoint.Win.Spread.PrintInfo = New FarPoint.Win.Spread.PrintInfo
 		Dim margin As FarPoint.Win.Spread.PrintMargin = New FarPoint.Win.Spread.PrintMargin
-		Dim mTgb As String
-		Dim mTgb1 As String
-		Dim mTgb2 As String
-		Dim mTgb3 As String
-		Dim mTgb4 As String
-		Dim mTgb7 As String
-		Dim mTgb8 As String
+		Dim titleFont As String
+		Dim titleLine As String
+		Dim printDate As String
+		Dim mealDate As String
+		Dim title As String
+		Dim ward As String
+		Dim infoLine As String
 
-		mTgb = ""
-		mTgb1 = ""
-		mTgb2 = ""
-		mTgb3 = ""
-		mTgb4 = ""
-		mTgb7 = ""
-		mTgb8 = ""
+		titleFont = ""
+		titleLine = ""
+		printDate = ""
+		mealDate = ""
+		title = ""
+		ward = ""
+		infoLine = ""
 
 		' The combo text is "NN 사업자", so the first two characters give the number. For example,
 		' "01 사업자" gives Val = 1. Only 1 to 4 are accepted.
-		Dim iBIUT As String = Strings.Left(cmbSaup.Text, 2)
-		If Val(iBIUT) < 1 Or Val(iBIUT) > 4 Then
+		Dim Saup As String = Strings.Left(cmbSaup.Text, 2)
+		If Val(Saup) < 1 Or Val(Saup) > 4 Then
 			Msg("사업자를 확인하세요.", MessageBoxButtons.OK, 1, "")
 			Exit Sub
 		End If
@@ -60,18 +60,18 @@ WHERE bl_auto = {auto}"
 			Exit Sub
 		End If
 
-		mTgb2 = Format(Date.Now, "yyyy-MM-dd")
-		mTgb3 = Format(Val(GetYmd), "0000년 00월 00일")
-		mTgb4 = " 배 식 명 단 "
-		If csCombo.SelectedValue(cmbStation) & "" = "00" Then mTgb7 = "전체" Else mTgb7 = cmbStation.Text
+		printDate = Format(Date.Now, "yyyy-MM-dd")
+		mealDate = Format(Val(GetYmd), "0000년 00월 00일")
+		title = " 배 식 명 단 "
+		If csCombo.SelectedValue(cmbStation) & "" = "00" Then ward = "전체" Else ward = cmbStation.Text
 
-		mTgb = "/fn""돋움""/fz""16""/fb1/fi0/fu1/fk0/fs1"
-		Dim mTgb9 As String = "/fn""돋움""/fz""10""/fb1/fi0/fu0/fk0/fs2"
+		titleFont = "/fn""돋움""/fz""16""/fb1/fi0/fu1/fk0/fs1"
+		Dim infoFont As String = "/fn""돋움""/fz""10""/fb1/fi0/fu0/fk0/fs2"
 		' /f1 and /f2 pick header fonts, /l /c /r align text, /n starts a new line and /p inserts
 		' the page number.
-		mTgb1 = mTgb & "/f1/c" & mTgb4 & "/n/n"
-		mTgb8 = mTgb9 & "/f2/l출력일자:" & mTgb2
-		mTgb8 = mTgb8 & "/f2/c배식일자:" & mTgb3 & "       병동:" & mTgb7 & "/f2/r#Page : /p/n"
+		titleLine = titleFont & "/f1/c" & title & "/n/n"
+		infoLine = infoFont & "/f2/l출력일자:" & printDate
+		infoLine = infoLine & "/f2/c배식일자:" & mealDate & "       병동:" & ward & "/f2/r#Page : /p/n"
 
 		printinfo.PrintType = PrintType.All
 		' A full list prints landscape and a single-meal list portrait, because fewer columns
@@ -81,7 +81,7 @@ WHERE bl_auto = {auto}"
 		printinfo.UseSmartPrint = True
 		printinfo.ShowGrid = True
 		printinfo.ShowShadows = False
-		printinfo.Header = mTgb1 & mTgb8
+		printinfo.Header = titleLine & infoLine
 		printinfo.Margin = margin
 		' margin is the same object already assigned to printinfo.Margin, so these values still
 		' apply.
@@ -126,10 +126,10 @@ WHERE bl_auto = {auto}"
 	Private Sub ComboSet_Jinchal()
 		' The current doctor selection is kept across the refill, because the list depends on the
 		' date.
-		Dim DayBeSikReg As String = CsCombo.SelectedValue(cmbJinchal)
+		Dim selectedDoctor As String = csCombo.SelectedValue(cmbJinchal)
 		MCombox_Doctor(cmbJinchal, Me.GetYmd, False, YangHanCode = "2", True)
-		If DayBeSikReg <> Nothing Then
-			CsCombo.SelectedValue(cmbJinchal) = DayBeSikReg
+		If selectedDoctor <> Nothing Then
+			csCombo.SelectedValue(cmbJinchal) = selectedDoctor
 		End If
 	End Sub
 
@@ -617,12 +617,12 @@ WHERE bl_auto = {auto}"
 			mitem(i - 1) = i * 100
 		Next
 
-		Dim mText As CellType.ComboBoxCellType = New ComboBoxCellType
-		mText.Editable = True
-		mText.Items = mitem
-		sprList.Sheets(0).Columns("아침칼로리").CellType = mText
-		sprList.Sheets(0).Columns("점심칼로리").CellType = mText
-		sprList.Sheets(0).Columns("저녁칼로리").CellType = mText
-		sprList.Sheets(0).Columns("기타칼로리").CellType = mText
+		Dim caloryCellType As CellType.ComboBoxCellType = New ComboBoxCellType
+		caloryCellType.Editable = True
+		caloryCellType.Items = mitem
+		sprList.Sheets(0).Columns("아침칼로리").CellType = caloryCellType
+		sprList.Sheets(0).Columns("점심칼로리").CellType = caloryCellType
+		sprList.Sheets(0).Columns("저녁칼로리").CellType = caloryCellType
+		sprList.Sheets(0).Columns("기타칼로리").CellType = caloryCellType
 	End Sub
 End Class
