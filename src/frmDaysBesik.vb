@@ -235,7 +235,7 @@ Partial Public Class frmDaysBesik
         ClearCode(dT, br.Yuhyung, br.Etc)
     End Sub
     ''' <summary>
-    ''' ByRef lets the cleared fields reach the caller even if BesikListRecord is a value type.
+    ''' BesikListRecord is a structure, so ByRef lets the cleared fields reach the caller.
     ''' </summary>
     Private Sub ClearCode(dT As DataTable, yuhyung As String, ByRef bl As BesikListRecord)
         If Not ExistCode(dT, bl.Gubun, yuhyung, "") Then

@@ -1,6 +1,6 @@
 Imports FarPoint.Win.Spread.CellType
 
-' Each job of the screen, run as a user would (issues 7, 8 and 9).
+' Each job of the screen, run as a user would.
 Public Class JobTests
     Private Shared ReadOnly Ymd As String = Today()
     ' 1001: today's row; 1002: a row three days ago, carried forward; 1003: nothing.

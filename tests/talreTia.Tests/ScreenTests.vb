@@ -1,4 +1,4 @@
-' The screen's start and its search (issues 5 and 6).
+' The screen's start and its search.
 Public Class ScreenTests
     Private Shared Function Cell(form As talreTia.frmDaysBesik, row As Integer, tag As String) As String
         With form.sprList.Sheets(0)
