@@ -599,8 +599,8 @@ Partial Public Class frmDaysBesik
         If FormLoadChk = False Then Exit Sub
 
         Dim ms As My.MySettings = New My.MySettings
-        ' The grid uses the value returned by Clamp with 9 and 20, not iiFontSize.Value directly.
-        ms.besik_FontSize = Clamp(iiFontSize.Value, 9, 20)
+        ' The grid uses the value clamped to the input's range, not iiFontSize.Value directly.
+        ms.besik_FontSize = Clamp(iiFontSize.Value, iiFontSize.MinValue, iiFontSize.MaxValue)
 
         sprList.Font = New Font(sprList.Font.FontFamily, ms.besik_FontSize)
         sprList.Sheets(0).Rows.Default.Height = 10 + ms.besik_FontSize
