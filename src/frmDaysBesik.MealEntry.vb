@@ -38,16 +38,16 @@ Partial Public Class frmDaysBesik
         dt = Nothing
 
         'CellType 객체 생성
-        Dim ComBox01 As New FarPoint.Win.Spread.CellType.ComboBoxCellType
-        ComBox01.Editable = True '사용자가 editor에 값을 직접 입력하도록 하기 위해서
-        ComBox01.ListWidth = 200
+        Dim memoCellType As New FarPoint.Win.Spread.CellType.ComboBoxCellType
+        memoCellType.Editable = True '사용자가 editor에 값을 직접 입력하도록 하기 위해서
+        memoCellType.ListWidth = 200
         ' One cell type instance is shared by all four memo columns.
-        ComBox01.Items = BrList
+        memoCellType.Items = BrList
 
-        sprList.Sheets(0).Columns("아침메모").CellType = ComBox01
-        sprList.Sheets(0).Columns("점심메모").CellType = ComBox01
-        sprList.Sheets(0).Columns("저녁메모").CellType = ComBox01
-        sprList.Sheets(0).Columns("기타메모").CellType = ComBox01
+        sprList.Sheets(0).Columns("아침메모").CellType = memoCellType
+        sprList.Sheets(0).Columns("점심메모").CellType = memoCellType
+        sprList.Sheets(0).Columns("저녁메모").CellType = memoCellType
+        sprList.Sheets(0).Columns("기타메모").CellType = memoCellType
     End Sub
 
     ''' <summary>
